@@ -738,7 +738,7 @@ Public Class MainForm
             Try
                 AddHandler FTP.BytesTransferred, AddressOf FTP_BytesTransferred
 
-                FTP.ServerAddress = "ftp.fileserver.example"
+                FTP.ServerAddress = Settings.GetServerAddress()
                 If Settings.GetPassive Then
                     FTP.ConnectMode = EnterpriseDT.Net.Ftp.FTPConnectMode.PASV
                 Else

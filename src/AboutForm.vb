@@ -1,0 +1,6 @@
+Public Class AboutForm
+
+    Private Sub AboutForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        ProductLabel.Text = Application.ProductName & " version " & Application.ProductVersion
+    End Sub
+End Class
