@@ -1,6 +1,6 @@
 Public Class AboutForm
 
     Private Sub AboutForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        ProductLabel.Text = Application.ProductName & " version " & Application.ProductVersion
+        ProductLabel.Text = ProductName & " version " & ProductVersion
     End Sub
 End Class
