@@ -61,13 +61,9 @@ Namespace AxPDFXCviewAxLib
         End Sub
 
         ''' <summary>
-        ''' The active document's file; setting it opens that file, or makes it active if it is open.
+        ''' Opens a file, or makes it the active document if it is open already.
         ''' </summary>
-        Public Property Src As String
-            Get
-                If ActiveDocument = -1 Then Return ""
-                Return Documents(ActiveDocument).FileName
-            End Get
+        Public WriteOnly Property Src As String
             Set(ByVal Value As String)
                 Dim Found = Documents.Where(Function(d) d.Value.FileName = Value).ToList()
                 If Found.Count > 0 Then

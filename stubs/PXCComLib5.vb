@@ -46,7 +46,7 @@ Namespace PXCComLib5
         ''' <summary>
         ''' The name of the default printer; SetAsDefaultPrinter keeps the one it replaces.
         ''' </summary>
-        Public Shared DefaultPrinter As String = ""
+        Private Shared DefaultPrinter As String = ""
         Private Shared LastJobID As Long = 0
 
         Private ReadOnly Name As String
