@@ -566,7 +566,7 @@ Public Class MainForm
         Dim tmp As Object
         Dim idx As Integer = ListBox.SelectedIndex
 
-        If idx < ListBox.Items.Count - 1 Then
+        If idx <> -1 AndAlso idx < ListBox.Items.Count - 1 Then
             tmp = ListBox.Items(idx)
             ListBox.Items(idx) = ListBox.Items(idx + 1)
             ListBox.Items(idx + 1) = tmp
