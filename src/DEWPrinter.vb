@@ -7,7 +7,7 @@ Module DEWPrinter
          If oPrinters.Count = 0 Then
             Return False
          Else
-            Using oPrinter As ManagementObject = oPrinters.Cast(Of Object)().ElementAtOrDefault(0)
+            Using oPrinter As ManagementObject = oPrinters.Cast(Of ManagementObject)().ElementAtOrDefault(0)
                oPrinter.Delete()
             End Using
             Return True

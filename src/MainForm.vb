@@ -217,7 +217,7 @@ Public Class MainForm
         If idx = -1 Then
             CloseViewerDocuments()
         Else
-            Viewer.src = CType(ListBox.Items(idx), ListItem).FileName
+            Viewer.Src = CType(ListBox.Items(idx), ListItem).FileName
         End If
         InitDocumentView()
         UpdateListboxButtons()
@@ -386,9 +386,7 @@ Public Class MainForm
             Viewer.SetProperty("Operations.NewDocument.FromBlank.PaperMode", "Standard")
             Viewer.SetProperty("Operations.NewDocument.FromBlank.PaperName", "Letter/ANSI A")
 
-            Dim tmp As Integer = 0
-            Viewer.DoVerb("", "CreateNewBlankDocument", Nothing, tmp)
-            idTarget = CInt(tmp)
+            Viewer.DoVerb("", "CreateNewBlankDocument", Nothing, idTarget)
 
             InitDocumentView()
 
